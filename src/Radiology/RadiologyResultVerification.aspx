@@ -1,5 +1,5 @@
 <%@ Page Title="" Language="VB" MasterPageFile="~/Radiology/RadiologyMaster.master"
-    AutoEventWireup="false" CodeFile="RadiologyResultVerification.aspx.vb" Inherits="Radiology_ResultVerification" %>
+    AutoEventWireup="false" CodeBehind="RadiologyResultVerification.aspx.vb" Inherits="Radiology_ResultVerification" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="head" runat="Server">
     <!--  Bootstrap -->
     <link href="../NuCode/bootstrap.css" rel="stylesheet" />
