@@ -7,9 +7,13 @@ Imports Npgsql
 ''' <summary>Puts the database back to tests/data.sql before each test.</summary>
 Public Class TestData
     Public Sub New()
+        Execute(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.sql")))
+    End Sub
+
+    Public Shared Sub Execute(ByVal strSql As String)
         Using con As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("Radiology").ConnectionString)
             con.Open()
-            Using cmd As New NpgsqlCommand(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.sql")), con)
+            Using cmd As New NpgsqlCommand(strSql, con)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
