@@ -77,7 +77,14 @@
                     <asp:Repeater ID="RptResultVerificationDetails" runat="server">
                        
                         <HeaderTemplate>
-                            
+                            <table id="tblResultVerification" class="table table-condensed" style="width: 100%;">
+                                <thead>
+                                    <tr>
+                                        <th>#</th><th>Patient ID</th><th>Patient Name</th><th>Bill #</th><th>Bill Date</th>
+                                        <th class="OrdrActnce">Work Order</th><th>Test Name</th><th>Radiologist</th><th></th><th></th>
+                                        <th>Verify</th><th>PACS</th>
+                                    </tr>
+                                </thead>
                         </HeaderTemplate>
                         <ItemTemplate>
                             <tr>
@@ -232,12 +239,15 @@
                         Style="display: none;" />
                     <input type="hidden" id="hdnTotTxt" runat="server" value="" />
                 </div>
+                <div>
                 <span class="Datacount" id="SpnVip" runat="server" style="font-weight: bold; margin-top: -5px;margin-left: -3px; padding-left: 5px;">0</span>
                 <img src='../Img/vvip.png'  alt='VVIP' title='VVIP' />
                     <span class="Datacount" id="SpnVVip" runat="server" style="font-weight: bold; margin-top: -5px;margin-left: -3px; padding-left: 5px;">0</span>
                 <img src='../Img/Emergency.png'  alt='Emergency' title='Emergency' />
                     <span class="Datacount" id="SpnEmerg" runat="server" style="font-weight: bold; margin-top: -5px;margin-left: -3px; padding-left: 5px;">0</span>
                 <img src='../Img/Priority.png'  alt='Emergency' title='Emergency' />
+                <div id="DivOP" style="cursor: default;" class="OP Legend LGShadow">
+                    OP
                 <span id="SpnOp" runat="server" style="margin-top: -19px; margin-left: 8px;" class="Datacount">10</span></div>
                 <div id="DivIP" style="cursor: default;" class="IP Legend LGShadow">
                     IP<span id="SpnIp" runat="server" style="" class="Datacount">10</span></div>
