@@ -17,7 +17,7 @@ Public Class BrowserTests
             Dim wait As New WebDriverWait(driver, TimeSpan.FromMinutes(2))
             wait.IgnoreExceptionTypes(GetType(StaleElementReferenceException))
             Dim rows = Function() String.Join(",", driver.FindElements(By.CssSelector("#tblResultVerification tbody [name$=hidBmNo]")).Select(Function(e) e.GetAttribute("value")))
-            driver.Navigate().GoToUrl(If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/") & PageClient.PageUrl)
+            driver.Navigate().GoToUrl(PageClient.SiteUrl & PageClient.PageUrl)
             driver.FindElement(By.Name("HoCode")).SendKeys("H1")
             driver.FindElement(By.Name("UserCode")).SendKeys("U1")
             driver.FindElement(By.CssSelector("[type=submit]")).Click()

@@ -3,14 +3,15 @@ Imports System.Net.Http
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' One browser session on the started site (SITE_URL, else http://127.0.0.1:8080/) that posts the page's own
+''' One browser session on the started site (on PORT, else 8080) that posts the page's own
 ''' form back as a full postback, the way the browser does without script.
 ''' </summary>
 Public Class PageClient
     Public Const PageUrl As String = "Radiology/RadiologyResultVerification.aspx?Module=RD"
     Public Const Prefix As String = "ctl00$ContentPlaceHolder1$"
+    Public Shared ReadOnly SiteUrl As String = "http://127.0.0.1:" & If(Environment.GetEnvironmentVariable("PORT"), "8080") & "/"
     Private ReadOnly _client As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer()}) With {
-        .BaseAddress = New Uri(If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8080/")),
+        .BaseAddress = New Uri(SiteUrl),
         .Timeout = TimeSpan.FromMinutes(3)}
     Public Html As String
 

@@ -9,7 +9,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' <summary>With nobody signed in, sends the request to the sign-in page (SignInUrl in Web.config) and ends it.</summary>
         Public Sub CheckSession()
             Dim ctx As HttpContext = HttpContext.Current
-            If ctx.Session Is Nothing OrElse ctx.Session("UserCode") Is Nothing Then
+            If ctx.Session("UserCode") Is Nothing Then
                 ctx.Response.Redirect(VirtualPathUtility.ToAbsolute(ConfigurationManager.AppSettings("SignInUrl")) & "?ReturnUrl=" & HttpUtility.UrlEncode(ctx.Request.RawUrl), True)
             End If
         End Sub
