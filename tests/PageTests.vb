@@ -92,7 +92,8 @@ Public Class PageTests
     <Fact>
     Public Sub PacsLinkFollowsTheFormat()
         _page.SignIn("H1", "U1")
-        Assert.Contains("href='http://pacs.test/view?PatientID=123&Username=pacsuser&Password=pacspass'", _page.Html)
+        Assert.Contains("href='http://pacs.test/view?PatientID=123'", _page.Html)
+        Assert.DoesNotContain("pacspass", _page.Html)
         Execute("UPDATE pacs_settings SET pacs_link_format = 'Format-1'")
         _page.PostBack("btnshow")
         Assert.Contains("href='http://pacs.test/view?00123'", _page.Html)

@@ -319,9 +319,15 @@ Partial Class Radiology_ResultVerification
                     _genFn.RunScript(Me, "$('.OrdrActnce').css('display','none');", True)
                 End If
             Else
-                ' The empty result is still bound so earlier rows are cleared from the repeater.
+                ' The empty result is still bound and the counts reset so earlier rows and counts
+                ' are cleared.
                 RptResultVerificationDetails.DataSource = dt.Select(sbSql.ToString(), "bmd_date DESC,bm_no,pdc_desc")
                 RptResultVerificationDetails.DataBind()
+                SpnVVip.InnerText = "0"
+                SpnVip.InnerText = "0"
+                SpnEmerg.InnerText = "0"
+                SpnIp.InnerText = "0"
+                SpnOp.InnerText = "0"
             End If
             _genFn.RunScript(Me, "SetDatatable();SetColor();", True)
         Catch ex As Exception
@@ -430,8 +436,9 @@ Partial Class Radiology_ResultVerification
             If _hospitalSettingsDto.PacsLink.Trim().Length > 0 Then
                 If _hospitalSettingsDto.PacsLinkFormat = "Format-4" Then
                     ' Val keeps only the numeric prefix of the id; for example, "00123" becomes
-                    ' 123, and "12AB" becomes 12.
-                    strLink = _hospitalSettingsDto.PacsLink & "PatientID=" & Val(strPID) & "&Username=" & _hospitalSettingsDto.PacsUserName & "&Password=" & _hospitalSettingsDto.PacsPassword
+                    ' 123, and "12AB" becomes 12. The viewer account stays on the server; the viewer
+                    ' asks for its own sign-in.
+                    strLink = _hospitalSettingsDto.PacsLink & "PatientID=" & Val(strPID)
                     ' The cell's existing markup is kept and placed after the new link.
                     Dim HtmlPack As String = tdPacs.InnerHtml
                     tdPacs.InnerHtml = " "
@@ -455,7 +462,7 @@ Partial Class Radiology_ResultVerification
         Dim mycon As String = "BW,PW,WW"
 
         If Not IsNothing(Request("SearchSelection")) Then
-            If mycon.Contains(Request("SearchSelection")) Then
+            If mycon.Split(","c).Contains(Request("SearchSelection")) Then
                 NSC = cmbWiseSelection.Items.FindByValue(Request("SearchSelection").Trim)
             Else
                 NSC = cmbWiseSelection.Items.FindByValue("BW")
