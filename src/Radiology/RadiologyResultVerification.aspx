@@ -41,7 +41,7 @@
                         <option value="PW">Patient ID Wise [Alt+2]</option>
                         <option value="WW">Work Order [Alt+3]</option>
                     </select>
-                    <input type="text" id="txtID" runat="server" class="Search" onblur="GetBIllNumber(this);"
+                    <input type="text" id="txtID" runat="server" class="Search" onblur="GetBillNumber(this);"
                         style="width: 14%;" placeholder="Bill #" />
                     <select id="cmbType" runat="server" class="Search" style="width: 15%;">
                         <option value="">--Type--</option>

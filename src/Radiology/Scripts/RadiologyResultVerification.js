@@ -42,7 +42,7 @@ function ShowError(kind, text) {
     showDialog(kind, $('<p>').addClass('msg' + kind).text(text));
 }
 
-function GetBIllNumber(box) {
+function GetBillNumber(box) {
     if ($.trim(box.value).length > 0) {
         search();
     }
