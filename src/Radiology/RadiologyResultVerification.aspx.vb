@@ -18,7 +18,7 @@ Partial Class Radiology_ResultVerification
         _genFn.CheckSession()
         If Not Page.IsPostBack Then
             Dim radBll As RadiologyBLL
-            Dim dtResultEntry As New DataTable
+            Dim dtViewStatus As New DataTable
             radBll = New RadiologyBLL
             ' The outlet is looked up once and kept in the session; the list query and parameter
             ' settings read it on every refresh.
@@ -26,10 +26,10 @@ Partial Class Radiology_ResultVerification
                 Session("OutletCode") = New RadiologyBLL().GetRadiooutlet(Session("HoCode"))
             End If
             LoadCategory()
-            dtResultEntry = radBll.GetDrWiseViewStatus(Session("HoCode").ToString, Session("UserCode").ToString)
-            If dtResultEntry.Rows.Count > 0 Then
-                If UCase(Trim(dtResultEntry.Rows(0)("MHC_SHOWVERI_DRONLY"))) = "Y" Then
-                    If IsDBNull(dtResultEntry.Rows(0)("DO_CODE")) OrElse Len(Trim(dtResultEntry.Rows(0)("DO_CODE"))) = 0 Then
+            dtViewStatus = radBll.GetDrWiseViewStatus(Session("HoCode").ToString, Session("UserCode").ToString)
+            If dtViewStatus.Rows.Count > 0 Then
+                If UCase(Trim(dtViewStatus.Rows(0)("MHC_SHOWVERI_DRONLY"))) = "Y" Then
+                    If IsDBNull(dtViewStatus.Rows(0)("DO_CODE")) OrElse Len(Trim(dtViewStatus.Rows(0)("DO_CODE"))) = 0 Then
                         DivRepeater.InnerHtml = "<div Class='cssNoContent'><asp:Label ID='LBLerror'  Visible='false' runat='server'>Doctor not mapped against user</asp:Label></div>"
                         ' Exit Sub leaves Page_Load entirely, so dates, list, CheckRights and the
                         ' startup script are all skipped for this request.
@@ -62,8 +62,8 @@ Partial Class Radiology_ResultVerification
 
     Sub CheckRights()
         Dim oDatatable As New DataTable
-        Dim oMenublL As New MenuBLL
-        oDatatable = oMenublL.GetUserMenuData(Current.Session("HoCode"), Current.Session("UserCode"), Current.Session("UserName"), "RD", "S", "")
+        Dim oMenuBLL As New MenuBLL
+        oDatatable = oMenuBLL.GetUserMenuData(Current.Session("HoCode"), Current.Session("UserCode"), Current.Session("UserName"), "RD", "S", "")
 
         ' Counts exactly 1, so a missing menu row hides the section, and so does a duplicated one.
         Dim PrevVerification As Integer = oDatatable.Select("[CMENU_UNIQUEID]='PRLVERIFCATION'").Count()
@@ -80,24 +80,24 @@ Partial Class Radiology_ResultVerification
         End If
     End Sub
     Sub FillProcedures()
-        Dim dtWard As New DataTable
+        Dim dtProcedureGroups As New DataTable
         Dim strTempPG As String = ""
         Dim strChk As String = ""
         Dim strActive As String = ""
         Dim strResult As String = ""
-        Dim rowWard As DataRow
+        Dim rowGroup As DataRow
         Dim i As Integer = 0
 
-        dtWard.Clear()
-        Dim radio_bll As New LabResultBLL
-        dtWard = radio_bll.GetProcedureGroups(Request("Module"), Session("UserCode"))
+        dtProcedureGroups.Clear()
+        Dim labResultBll As New LabResultBLL
+        dtProcedureGroups = labResultBll.GetProcedureGroups(Request("Module"), Session("UserCode"))
         strTempPG = hdnNSCode.Value
 
-        If dtWard.Rows.Count > 0 Then
+        If dtProcedureGroups.Rows.Count > 0 Then
             strResult = "<span style=""line-height: 10px;margin-top: -10px;"" class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 19px;'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../Img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);width: 14px;height: 14px;margin-right: 6px;margin-top:19px;'><ul>"
-            For Each rowWard In dtWard.Select("", "PGC_DESC")
+            For Each rowGroup In dtProcedureGroups.Select("", "PGC_DESC")
                 If hdnNSCode.Value <> "" Then
-                    If hdnNSCode.Value.Contains(rowWard("PG_CODE").ToString) Then
+                    If hdnNSCode.Value.Contains(rowGroup("PG_CODE").ToString) Then
                         strActive = " class='Active' "
                         strChk = " checked='checked' "
                     Else
@@ -111,7 +111,7 @@ Partial Class Radiology_ResultVerification
                 End If
                 ' The 1-based counter keeps checkbox ids unique and ties each label to its box.
                 i = i + 1
-                strResult = strResult + "<li data-Nscode=" & rowWard("PG_CODE") & "><a href='#' " & strActive & "><input type='checkbox' " & strChk & " id=chkProcedure" & i.ToString() & " style='float: left;margin-right: 19px;top: 3px;'/><label for=chkProcedure" & i.ToString() & ">" & Trim(StrConv(Trim(rowWard("PGC_DESC")), VbStrConv.ProperCase)) & "</label></a></li>"
+                strResult = strResult + "<li data-Nscode=" & rowGroup("PG_CODE") & "><a href='#' " & strActive & "><input type='checkbox' " & strChk & " id=chkProcedure" & i.ToString() & " style='float: left;margin-right: 19px;top: 3px;'/><label for=chkProcedure" & i.ToString() & ">" & Trim(StrConv(Trim(rowGroup("PGC_DESC")), VbStrConv.ProperCase)) & "</label></a></li>"
             Next
             strResult = strResult + "</ul>"
             strResult += "<input type='button' class='NewButton' id='btnNurseOk' value='Ok' runat='server' style='width: 55px;margin-left: 147px;margin-top: 5px;margin-bottom: 5px;'/>"
@@ -126,7 +126,7 @@ Partial Class Radiology_ResultVerification
         Dim dt As DataTable
         Dim sbSql As System.Text.StringBuilder
         Dim strTempPG As String
-        Dim objRepeater As DataRow
+        Dim rowGroup As DataRow
         Try
             Dim dateFromDate, dateto As Date
             Dim rad_bll As RadiologyBLL
@@ -148,11 +148,11 @@ Partial Class Radiology_ResultVerification
             If hdnNSCode.Value.Trim().Length > 0 Then
                 strTempPG = strTempPG + QuoteCodeList(hdnNSCode.Value.Trim())
             Else
-                Dim radio_bll As New LabResultBLL
-                dt = radio_bll.GetProcedureGroups(Request("Module"), Session("UserCode"))
+                Dim labResultBll As New LabResultBLL
+                dt = labResultBll.GetProcedureGroups(Request("Module"), Session("UserCode"))
                 If dt.Rows.Count > 0 Then
-                    For Each objRepeater In dt.Select("", "PGC_DESC")
-                        strTempPG = strTempPG + "'" & objRepeater("PG_CODE").Trim() & "',"
+                    For Each rowGroup In dt.Select("", "PGC_DESC")
+                        strTempPG = strTempPG + "'" & rowGroup("PG_CODE").Trim() & "',"
                     Next
                 End If
             End If
@@ -458,22 +458,22 @@ Partial Class Radiology_ResultVerification
     Sub FocuscmbWiseSelection()
         ' Clears any prior choice so only one option ends up selected.
         cmbWiseSelection.SelectedIndex = -1
-        Dim NSC As System.Web.UI.WebControls.ListItem
-        Dim mycon As String = "BW,PW,WW"
+        Dim itmSelection As System.Web.UI.WebControls.ListItem
+        Dim strSelections As String = "BW,PW,WW"
 
         If Not IsNothing(Request("SearchSelection")) Then
-            If mycon.Split(","c).Contains(Request("SearchSelection")) Then
-                NSC = cmbWiseSelection.Items.FindByValue(Request("SearchSelection").Trim)
+            If strSelections.Split(","c).Contains(Request("SearchSelection")) Then
+                itmSelection = cmbWiseSelection.Items.FindByValue(Request("SearchSelection").Trim)
             Else
-                NSC = cmbWiseSelection.Items.FindByValue("BW")
+                itmSelection = cmbWiseSelection.Items.FindByValue("BW")
             End If
         Else
-            NSC = cmbWiseSelection.Items.FindByValue("BW")
+            itmSelection = cmbWiseSelection.Items.FindByValue("BW")
         End If
         ' The item found by value is reselected by its text, and that text becomes the placeholder
         ' of the ID box.
-        cmbWiseSelection.Items.FindByText(NSC.ToString).Selected = True
-        txtID.Attributes.Add("placeholder", NSC.ToString)
+        cmbWiseSelection.Items.FindByText(itmSelection.ToString).Selected = True
+        txtID.Attributes.Add("placeholder", itmSelection.ToString)
         txtID.Focus()
     End Sub
 
