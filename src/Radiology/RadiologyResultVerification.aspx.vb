@@ -81,7 +81,6 @@ Partial Class Radiology_ResultVerification
     End Sub
     Sub FillProcedures()
         Dim dtProcedureGroups As New DataTable
-        Dim strTempPG As String = ""
         Dim strChk As String = ""
         Dim strActive As String = ""
         Dim strResult As String = ""
@@ -91,7 +90,6 @@ Partial Class Radiology_ResultVerification
         dtProcedureGroups.Clear()
         Dim labResultBll As New LabResultBLL
         dtProcedureGroups = labResultBll.GetProcedureGroups(Request("Module"), Session("UserCode"))
-        strTempPG = hdnNSCode.Value
 
         If dtProcedureGroups.Rows.Count > 0 Then
             strResult = "<span style=""line-height: 10px;margin-top: -10px;"" class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 19px;'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../Img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);width: 14px;height: 14px;margin-right: 6px;margin-top:19px;'><ul>"
@@ -446,7 +444,7 @@ Partial Class Radiology_ResultVerification
                     tdPacs.InnerHtml = "<a href='" & strLink & "' " & IIf(Left(strLink, 4).ToLower = "http", " target='_blank' ", "") & " class='' style='color: rgb(9, 94, 162);text-decoration: none;padding: 5px;position:relative; top:2px;' title='PACS View'><img src='../Radiology/img/PACSViewer.png' alt='PACS View' height='24'/></a>" & HtmlPack
                 Else
                     ' Other formats append the trimmed id exactly as stored.
-                    strLink = _hospitalSettingsDto.PacsLink + strPID.ToString().Trim()
+                    strLink = _hospitalSettingsDto.PacsLink + strPID.Trim()
                     Dim HtmlPack As String = tdPacs.InnerHtml
                     tdPacs.InnerHtml = " "
                     tdPacs.InnerHtml = tdPacs.InnerHtml + "<a href='" & strLink & "' " & IIf(Left(strLink, 4).ToLower = "http", " target='_blank' ", "") & " class='' style='color: rgb(9, 94, 162);text-decoration: none;padding: 5px;position:relative;top:2px;' title='PACS View'><img src='../Radiology/img/PACSViewer.png' alt='PACS View' height='24'/></a>" & HtmlPack
